@@ -102,7 +102,7 @@ Public Class GenerateImage
 
         If Request.Params.Get("ROWS") <> "" And Request.Params.Get("ROWS") <> Nothing Then
             Try
-                PDF417Barcode1.PDFColumns() = Convert.ToInt32(Request.Params.Get("ROWS"))
+                PDF417Barcode1.PDFRows() = Convert.ToInt32(Request.Params.Get("ROWS"))
             Catch
             End Try
         End If

@@ -1,0 +1,1 @@
+<%@ Page Inherits="DataMatrixStreamVB.GenerateImage" AutoEventWireup="false" %><%@ Register TagPrefix="cc1" Namespace="MidaDex.DataMatrixServerControl" Assembly="MidaDex.ServerControls" %><cc1:DataMatrixBarcode id="DataMatrixBarcode1" runat="server" />

@@ -1,0 +1,1 @@
+<%@ Page Inherits="AztecStreamVB.GenerateImage" AutoEventWireup="false" %><%@ Register TagPrefix="cc1" Namespace="MidaDex.AztecServerControl" Assembly="MidaDex.ServerControls" %><cc1:AztecBarcode id="AztecBarcode1" runat="server" />

@@ -1,0 +1,1 @@
+<%@ Page Inherits="MaxicodeStreamVB.GenerateImage" AutoEventWireup="false" %><%@ Register TagPrefix="cc1" Namespace="MidaDex.MaxicodeServerControl" Assembly="MidaDex.ServerControls" %><cc1:Maxicode id="Maxicode1" runat="server" />

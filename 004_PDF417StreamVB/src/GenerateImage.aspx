@@ -1,0 +1,1 @@
+<%@ Page Inherits="PDF417StreamVB.GenerateImage" AutoEventWireup="false" %><%@ Register TagPrefix="cc1" Namespace="MidaDex.PDF417ServerControl" Assembly="MidaDex.ServerControls" %><cc1:PDF417Barcode id="PDF417Barcode1" runat="server" />

@@ -1,0 +1,1 @@
+<%@ Application Inherits="PDF417StreamVB.Global" %>
