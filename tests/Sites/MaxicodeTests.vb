@@ -15,12 +15,11 @@ Public Class MaxicodeTests
     End Sub
 
     <Theory>
-    <InlineData("Rotate=90", 316, 333)>
-    <InlineData("Rotate=45", 333, 316)>
+    <InlineData("IR=300&Rotate=90", 316, 333)>
+    <InlineData("IR=300&Rotate=45", 333, 316)>
     <InlineData("IR=abc", 107, 101)>
     Public Sub RulesShowInTheSize(query As String, width As Integer, height As Integer)
-        Dim image = Fetch("003", If(query.StartsWith("IR"), query, "IR=300&" & query))
-        Assert.Equal(New Size(width, height), image.Size)
+        Assert.Equal(New Size(width, height), Fetch("003", query).Size)
     End Sub
 
 End Class
