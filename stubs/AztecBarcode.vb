@@ -42,8 +42,9 @@ Namespace MidaDex.AztecServerControl
             Dim text = Tilde(DataToEncode & MessageAppend)
             Dim count = Math.Max(1, Math.Min(NumberOfSymbols, text.Length))
             Dim hints As New Dictionary(Of EncodeHintType, Object) From {{EncodeHintType.ERROR_CORRECTION, ErrorCorrectionLevel}}
+            Dim start = Function(i As Integer) i * text.Length \ count
             Dim symbols = Enumerable.Range(0, count).Select(
-                Function(i) New AztecWriter().encode(text.Substring(i * text.Length \ count, (i + 1) * text.Length \ count - i * text.Length \ count), BarcodeFormat.AZTEC, 0, 0, hints))
+                Function(i) New AztecWriter().encode(text.Substring(start(i), start(i + 1) - start(i)), BarcodeFormat.AZTEC, 0, 0, hints))
             Return Draw(symbols.ToArray(), 1, RotationAngle)
         End Function
 
