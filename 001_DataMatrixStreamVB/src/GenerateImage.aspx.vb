@@ -293,33 +293,35 @@ Public Class GenerateImage
             End Try
         End If
 
+        ' The image is produced by this call, so every property above must already be
+        ' assigned.
+        Dim barcodeImage As System.Drawing.Image = DataMatrixBarcode1.GetBitmapImageForBinaryStream
         If Not Request.Params.Get("FORMAT") = "" And _
             Not Request.Params.Get("FORMAT") Is Nothing Then
             If Request.Params.Get("FORMAT").Equals("JPEG") Then
                 ' The content type is set before any bytes are written, and it must match the
                 ' format passed to Save.
                 Response.ContentType = "image/jpeg"
-                ' The image is produced by this call, so every property above must already be
-                ' assigned.
-                DataMatrixBarcode1.GetBitmapImageForBinaryStream.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
             Else
                 Response.ContentType = "image/gif"
-                DataMatrixBarcode1.GetBitmapImageForBinaryStream.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
             End If
         ElseIf Not Request.Params.Get("I") = "" And _
             Not Request.Params.Get("I") Is Nothing Then
 
             If Request.Params.Get("I").Equals("JPEG") Then
                 Response.ContentType = "image/jpeg"
-                DataMatrixBarcode1.GetBitmapImageForBinaryStream.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
             Else
                 Response.ContentType = "image/gif"
-                DataMatrixBarcode1.GetBitmapImageForBinaryStream.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
             End If
         Else
             Response.ContentType = "image/gif"
-            DataMatrixBarcode1.GetBitmapImageForBinaryStream.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+            barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
         End If
+        barcodeImage.Dispose()
 
     End Sub
 End Class

@@ -193,26 +193,28 @@ Public Class GenerateImage
 
         'FORMAT / I: Image file format
         'JPEG gives a JPEG image; any other value, or none, gives a GIF image.
+        Dim barcodeImage As System.Drawing.Image = AztecBarcode1.GetBitmapImageForBinaryStream
         If Request.Params.Get("FORMAT") <> "" And Request.Params.Get("FORMAT") <> Nothing Then
             If Request.Params.Get("FORMAT").Equals("JPEG") Then
                 Response.ContentType = "image/jpeg"
-                CType(AztecBarcode1.GetBitmapImageForBinaryStream, System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
             Else
                 Response.ContentType = "image/gif"
-                CType(AztecBarcode1.GetBitmapImageForBinaryStream, System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
             End If
         ElseIf Request.Params.Get("I") <> "" And Request.Params.Get("I") <> Nothing Then
             If Request.Params.Get("I").Equals("JPEG") Then
                 Response.ContentType = "image/jpeg"
-                CType(AztecBarcode1.GetBitmapImageForBinaryStream, System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
             Else
                 Response.ContentType = "image/gif"
-                CType(AztecBarcode1.GetBitmapImageForBinaryStream, System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
             End If
         Else
             Response.ContentType = "image/gif"
-            CType(AztecBarcode1.GetBitmapImageForBinaryStream, System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+            barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
         End If
+        barcodeImage.Dispose()
 
     End Sub
 

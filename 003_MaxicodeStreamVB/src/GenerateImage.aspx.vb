@@ -112,7 +112,9 @@ Public Class GenerateImage
       End If
       ' The image is rendered last, so every setting above is already applied when the bitmap is
       ' made.
-      CType(Me.Maxicode1.GetBitmapImageForBinaryStream, System.Drawing.Image).Save(Response.OutputStream, ImageFormat.Jpeg)
+      Dim barcodeImage As System.Drawing.Image = Me.Maxicode1.GetBitmapImageForBinaryStream
+      barcodeImage.Save(Response.OutputStream, ImageFormat.Jpeg)
+      barcodeImage.Dispose()
   End Sub
 
 End Class

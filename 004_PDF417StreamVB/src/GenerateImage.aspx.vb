@@ -216,29 +216,31 @@ Public Class GenerateImage
         '------------------------------------------------------
         ' Output format
         '------------------------------------------------------
+        Dim barcodeImage As System.Drawing.Image = PDF417Barcode1.GetBitmapImageForBinaryStream()
         If Request.Params.Get("FORMAT") <> "" And Request.Params.Get("FORMAT") <> Nothing Then
             ' FORMAT takes precedence over I, and only exact uppercase "JPEG" selects JPEG. Every
             ' other value, and the fallback branch, gives GIF.
             If (Request.Params.Get("FORMAT").Equals("JPEG")) Then
                 ' ContentType is set before any image bytes are written to the output stream.
                 Response.ContentType = "image/jpeg"
-                CType(PDF417Barcode1.GetBitmapImageForBinaryStream(), System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
             Else
                 Response.ContentType = "image/gif"
-                CType(PDF417Barcode1.GetBitmapImageForBinaryStream(), System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
             End If
         ElseIf (Request.Params.Get("I") <> "" And Request.Params.Get("I") <> Nothing) Then
             If (Request.Params.Get("I").Equals("JPEG")) Then
                 Response.ContentType = "image/jpeg"
-                CType(PDF417Barcode1.GetBitmapImageForBinaryStream(), System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Jpeg)
             Else
                 Response.ContentType = "image/gif"
-                CType(PDF417Barcode1.GetBitmapImageForBinaryStream(), System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+                barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
             End If
         Else
             Response.ContentType = "image/gif"
-            CType(PDF417Barcode1.GetBitmapImageForBinaryStream(), System.Drawing.Image).Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
+            barcodeImage.Save(Response.OutputStream, System.Drawing.Imaging.ImageFormat.Gif)
         End If
+        barcodeImage.Dispose()
     End Sub
 
 End Class

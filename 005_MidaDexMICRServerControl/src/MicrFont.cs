@@ -24,7 +24,7 @@ namespace MidaDex.MICRServerControl
 		public Bitmap renderFontTogether (string mkirString)
 		{
 			//returns the mkir font as single image.
-			if (mkirString == null)
+			if (string.IsNullOrEmpty(mkirString))
 			{
 				return null;
 			}

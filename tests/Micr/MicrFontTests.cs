@@ -20,9 +20,11 @@ public class MicrFontTests
 		Assert.Equal(new Size(60, 173), Font(RotateFlipType.Rotate90FlipNone).renderFontTogether("123").Size);
 	}
 
-	[Fact]
-	public void NullGivesNull()
+	[Theory]
+	[InlineData(null)]
+	[InlineData("")]
+	public void NoTextGivesNull(string text)
 	{
-		Assert.Null(Font(RotateFlipType.RotateNoneFlipNone).renderFontTogether(null));
+		Assert.Null(Font(RotateFlipType.RotateNoneFlipNone).renderFontTogether(text));
 	}
 }
