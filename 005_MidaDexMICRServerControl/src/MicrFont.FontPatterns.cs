@@ -4,23 +4,23 @@ namespace MidaDex.MICRServerControl
     {
         internal string[] GetFontPatterns()
         {
-            string[] strArray1 = new string[15];
-            strArray1[0] = global::StringDecoder.Decode("");
-            strArray1[1] = global::StringDecoder.Decode("");
-            strArray1[2] = global::StringDecoder.Decode("");
-            strArray1[3] = global::StringDecoder.Decode("");
-            strArray1[4] = global::StringDecoder.Decode("");
-            strArray1[5] = global::StringDecoder.Decode("");
-            strArray1[6] = global::StringDecoder.Decode("");
-            strArray1[7] = global::StringDecoder.Decode("");
-            strArray1[8] = global::StringDecoder.Decode("");
-            strArray1[9] = global::StringDecoder.Decode("");
-            strArray1[10] = global::StringDecoder.Decode("");
-            strArray1[11] = global::StringDecoder.Decode("");
-            strArray1[12] = global::StringDecoder.Decode("");
-            strArray1[13] = global::StringDecoder.Decode("");
-            strArray1[14] = global::StringDecoder.Decode("");
-            return strArray1;
+            string[] patterns = new string[15];
+            patterns[0] = StringDecoder.Decode("");
+            patterns[1] = StringDecoder.Decode("");
+            patterns[2] = StringDecoder.Decode("");
+            patterns[3] = StringDecoder.Decode("");
+            patterns[4] = StringDecoder.Decode("");
+            patterns[5] = StringDecoder.Decode("");
+            patterns[6] = StringDecoder.Decode("");
+            patterns[7] = StringDecoder.Decode("");
+            patterns[8] = StringDecoder.Decode("");
+            patterns[9] = StringDecoder.Decode("");
+            patterns[10] = StringDecoder.Decode("");
+            patterns[11] = StringDecoder.Decode("");
+            patterns[12] = StringDecoder.Decode("");
+            patterns[13] = StringDecoder.Decode("");
+            patterns[14] = StringDecoder.Decode("");
+            return patterns;
         }
     }
 }

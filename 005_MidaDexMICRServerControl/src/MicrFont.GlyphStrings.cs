@@ -4,7 +4,7 @@ namespace MidaDex.MICRServerControl
     {
         internal string[] GetGlyphStrings()
         {
-            var start = new[]
+            return new[]
                             {
                                 StringDecoder.Decode(""),
                                 StringDecoder.Decode(""),
@@ -22,8 +22,6 @@ namespace MidaDex.MICRServerControl
                                 StringDecoder.Decode(""),
                                 StringDecoder.Decode("")
                             };
-
-            return start;
         }
     }
 }

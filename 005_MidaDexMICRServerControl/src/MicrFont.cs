@@ -12,24 +12,24 @@ namespace MidaDex.MICRServerControl
 		internal RotateFlipType Rotation;
 		internal PrintCharacterIntensities Intensity;
 
-		public MicrFont (Color CharColor, Color BackgroundColor, int CharSpacing, RotateFlipType rotate, PrintCharacterIntensities PrntIntenity)
+		public MicrFont (Color CharColor, Color BackgroundColor, int CharSpacing, RotateFlipType rotate, PrintCharacterIntensities PrintIntensity)
 		{
 			ForegroundColor = CharColor;
 			this.BackgroundColor = BackgroundColor;
 			this.CharSpacing = CharSpacing;
 			Rotation = rotate;
-			Intensity = PrntIntenity;
+			Intensity = PrintIntensity;
 		}
 
-		public Bitmap renderFontTogether (string mkirString)
+		public Bitmap renderFontTogether (string micrString)
 		{
-			//returns the mkir font as single image.
-			if (string.IsNullOrEmpty(mkirString))
+			//returns the MICR font as single image.
+			if (string.IsNullOrEmpty(micrString))
 			{
 				return null;
 			}
 
-			mkirString = GetNominalGlyphs(mkirString);
+			micrString = GetTextOrDefault(micrString);
 
 			string[] fonts = null;
 
@@ -51,7 +51,7 @@ namespace MidaDex.MICRServerControl
 			int imgHeight = 60;
 			// Glyphs are 55 pixels wide with spacing only between characters, e.g. 3 characters
 			// and CharSpacing 4 give 165 + 8 = 173 pixels.
-			int imgWidth = (55 * mkirString.Length) + (CharSpacing * (mkirString.Length - 1));
+			int imgWidth = (55 * micrString.Length) + (CharSpacing * (micrString.Length - 1));
 
 			Bitmap workingBitmap = new Bitmap(imgWidth, imgHeight);
 			workingBitmap.SetResolution(600, 600);
@@ -68,22 +68,20 @@ namespace MidaDex.MICRServerControl
 
 			try
 			{
-				for (int i = 0; i < mkirString.Length; i++)
+				for (int i = 0; i < micrString.Length; i++)
 				{
 					// j is -1 for a character not in the decoded lookup string, so fonts[j] throws
 					// and the catch returns the bitmap drawn so far.
-					int j = StringDecoder.Decode("jkhinolmbc\u001B\u0018\u0019\u001Ez").IndexOf(mkirString.Substring(i, 1));
-					for (int height = 0; height < 60; height++)
+					int j = StringDecoder.Decode("jkhinolmbc\u001B\u0018\u0019\u001Ez").IndexOf(micrString.Substring(i, 1));
+					for (int height = 0; height < imgHeight; height++)
 					{
 						for (int width = 0; width < 55; width++)
 						{
 							pW = strW + width;
 							//Current position of settter
-							Boolean blnCheck = false;
 							// Each glyph pattern is read as a 60-row by 55-column grid, row-major,
-							// so cell (height, width) sits at index height * 55 + width and the
-							// substring length always works out to 1.
-							blnCheck = (fonts[j].Substring((height * 55) + width, (height * 55) + width + 1 - ((height * 55) + width))).Equals(StringDecoder.Decode("y"));
+							// so cell (height, width) sits at index height * 55 + width.
+							Boolean blnCheck = fonts[j].Substring((height * 55) + width, 1).Equals(StringDecoder.Decode("y"));
 							if (blnCheck)
 							{
 								//determines whether to use the fontcolor
@@ -95,7 +93,7 @@ namespace MidaDex.MICRServerControl
 							}
 						}
 						//This if checks to see whether it has set a character for the next character it will wait till the next loop and not set the character spacing
-						if (i != mkirString.Length - 1)
+						if (i != micrString.Length - 1)
 						{
 							// Spacing columns follow every row except for the last character,
 							// which keeps pW inside imgWidth.
@@ -122,15 +120,15 @@ namespace MidaDex.MICRServerControl
 			return workingBitmap;
 		}
 
-		internal string GetNominalGlyphs(string e)
+		internal string GetTextOrDefault(string text)
 		{
-			if (e == null)
+			if (text == null)
 			{
 				return StringDecoder.Decode("");
 			}
 			else
 			{
-				return e;
+				return text;
 			}
 		}
 	}
