@@ -31,9 +31,6 @@ Public Class GenerateImage
 
         'Put user code to initialize the page here
 
-        Dim YesNo As Boolean
-        YesNo = True
-
         ' A missing parameter compares equal to "" in VB, so the first test already rejects it.
         ' And evaluates both sides, which is harmless here since neither side throws.
         If Not Request.Params.Get("Barcode") = "" And _
@@ -97,11 +94,10 @@ Public Class GenerateImage
             Dim TildeValue As String = Request.Params.Get("PT")
             ' Matching is exact and case-sensitive, so only Y, Yes, True, TRUE, T, t, true, yes
             ' and y turn tilde handling on. Anything else, including "YES" or "N", turns it off.
-            ' YesNo is always True, so each test is just the Equals result.
-            If TildeValue.Equals("Y") = YesNo Or TildeValue.Equals("Yes") = YesNo Or _
-                TildeValue.Equals("True") = YesNo Or TildeValue.Equals("TRUE") = YesNo Or _
-                TildeValue.Equals("T") = YesNo Or TildeValue.Equals("t") = YesNo Or _
-                TildeValue.Equals("true") = YesNo Or TildeValue.Equals("yes") = YesNo Or _
+            If TildeValue.Equals("Y") Or TildeValue.Equals("Yes") Or _
+                TildeValue.Equals("True") Or TildeValue.Equals("TRUE") Or _
+                TildeValue.Equals("T") Or TildeValue.Equals("t") Or _
+                TildeValue.Equals("true") Or TildeValue.Equals("yes") Or _
                 TildeValue.Equals("y") Then
                 DataMatrixBarcode1.ApplyTilde = True
             Else

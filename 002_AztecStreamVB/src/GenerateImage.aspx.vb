@@ -23,7 +23,6 @@ Public Class GenerateImage
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Handles the parameters passed in the query string and sets the public properties for AztecBarcode1 Server Control
-        Dim booTrue As Boolean = True
 
         'GenerateImage.aspx works with query string parameters to generate the requested
         'image from the Server Control. Existing parameter values will always OVERWRITE the
@@ -116,7 +115,7 @@ Public Class GenerateImage
         'Any other value sets it to False.
         If Request.Params.Get("RI") <> "" And Request.Params.Get("RI") <> Nothing Then
             With Request.Params.Get("RI")
-                If .Equals("Y") = booTrue Or .Equals("Yes") = booTrue Or .Equals("True") = booTrue Or .Equals("TRUE") = booTrue Or .Equals("T") = booTrue Or .Equals("t") = booTrue Or .Equals("true") = booTrue Or .Equals("yes") = booTrue Or .Equals("y") = booTrue Then
+                If .Equals("Y") Or .Equals("Yes") Or .Equals("True") Or .Equals("TRUE") Or .Equals("T") Or .Equals("t") Or .Equals("true") Or .Equals("yes") Or .Equals("y") Then
                     AztecBarcode1.ReaderInitialization = True
                 Else
                     AztecBarcode1.ReaderInitialization = False
@@ -148,7 +147,7 @@ Public Class GenerateImage
         'Any other value sets it to False.
         If Request.Params.Get("PT") <> "" And Request.Params.Get("PT") <> Nothing Then
             With Request.Params.Get("PT")
-                If .Equals("Y") = booTrue Or .Equals("Yes") = booTrue Or .Equals("True") = booTrue Or .Equals("TRUE") = booTrue Or .Equals("T") = booTrue Or .Equals("t") = booTrue Or .Equals("true") = booTrue Or .Equals("yes") = booTrue Or .Equals("y") Then
+                If .Equals("Y") Or .Equals("Yes") Or .Equals("True") Or .Equals("TRUE") Or .Equals("T") Or .Equals("t") Or .Equals("true") Or .Equals("yes") Or .Equals("y") Then
                     AztecBarcode1.ApplyTilde = True
                 Else
                     AztecBarcode1.ApplyTilde = False

@@ -34,7 +34,6 @@ Public Class GenerateImage
   ''' <param name="e">e</param>
   Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     ' Put user code to initialize the page here
-    Dim tmpBoolian As Boolean = True
 
     ' Valid parameters check
     If (Not (Request.Params.Get("Barcode")) = "" And Not (Request.Params.Get("Barcode")) = Nothing) Then
@@ -53,11 +52,10 @@ Public Class GenerateImage
     End If
     If (Not (Request.Params.Get("PT")) = "" And Not (Request.Params.Get("PT")) = Nothing) Then
       ' select parameter
-      Dim tmpString As String = Request.Params.Get("PT")
+      Dim tildeValue As String = Request.Params.Get("PT")
         ' Only these seven exact spellings turn tildes on. Any other value, such as "YES" or
-        ' "1", turns them off. tmpBoolian is always True, so each test is just the Equals
-        ' result.
-        If (tmpString.Equals("Y") = tmpBoolian Or tmpString.Equals("Yes") = tmpBoolian Or tmpString.Equals("True") = tmpBoolian Or tmpString.Equals("TRUE") = tmpBoolian Or tmpString.Equals("true") = tmpBoolian Or tmpString.Equals("yes") = tmpBoolian Or tmpString.Equals("y") = tmpBoolian) Then
+        ' "1", turns them off.
+        If (tildeValue.Equals("Y") Or tildeValue.Equals("Yes") Or tildeValue.Equals("True") Or tildeValue.Equals("TRUE") Or tildeValue.Equals("true") Or tildeValue.Equals("yes") Or tildeValue.Equals("y")) Then
           Me.Maxicode1.ApplyTilde = True
         Else
           Me.Maxicode1.ApplyTilde = False

@@ -32,7 +32,6 @@ Public Class GenerateImage
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
-        Dim truefalse As Boolean = True
         ' code to take the values in the query string and put them into the barcode properties
 
 
@@ -152,10 +151,9 @@ Public Class GenerateImage
 
         If Request.Params.Get("TRN") <> "" And Request.Params.Get("TRN") <> Nothing Then
             Dim strTruncated As String = Request.Params.Get("TRN")
-            ' Comparing Equals with truefalse, which is always True, gives the same result as
-            ' Equals alone, so the mixed forms act alike. Accepted values are Y, y, Yes, yes,
-            ' True, TRUE, true, T and t. Anything else sets it false.
-            If strTruncated.Equals("Y") = truefalse Or strTruncated.Equals("Yes") = truefalse Or strTruncated.Equals("True") = truefalse Or strTruncated.Equals("TRUE") = truefalse Or strTruncated.Equals("T") = truefalse Or strTruncated.Equals("t") = truefalse Or strTruncated.Equals("y") Or strTruncated.Equals("yes") = truefalse Or strTruncated.Equals("true") Then
+            ' Accepted values are Y, y, Yes, yes, True, TRUE, true, T and t. Anything else sets
+            ' it false.
+            If strTruncated.Equals("Y") Or strTruncated.Equals("Yes") Or strTruncated.Equals("True") Or strTruncated.Equals("TRUE") Or strTruncated.Equals("T") Or strTruncated.Equals("t") Or strTruncated.Equals("y") Or strTruncated.Equals("yes") Or strTruncated.Equals("true") Then
                 PDF417Barcode1.Truncated() = True
             Else
                 PDF417Barcode1.Truncated() = False
@@ -164,7 +162,7 @@ Public Class GenerateImage
 
         If Request.Params.Get("PT") <> "" And Request.Params.Get("PT") <> Nothing Then
             Dim strApplyTilde As String = Request.Params.Get("PT")
-            If strApplyTilde.Equals("Y") = truefalse Or strApplyTilde.Equals("Yes") = truefalse Or strApplyTilde.Equals("True") = truefalse Or strApplyTilde.Equals("TRUE") = truefalse Or strApplyTilde.Equals("T") = truefalse Or strApplyTilde.Equals("t") = truefalse Or strApplyTilde.Equals("y") Or strApplyTilde.Equals("yes") = truefalse Or strApplyTilde.Equals("true") Then
+            If strApplyTilde.Equals("Y") Or strApplyTilde.Equals("Yes") Or strApplyTilde.Equals("True") Or strApplyTilde.Equals("TRUE") Or strApplyTilde.Equals("T") Or strApplyTilde.Equals("t") Or strApplyTilde.Equals("y") Or strApplyTilde.Equals("yes") Or strApplyTilde.Equals("true") Then
                 PDF417Barcode1.ApplyTilde() = True
             Else
                 PDF417Barcode1.ApplyTilde() = False
